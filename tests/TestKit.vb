@@ -1,0 +1,64 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Records and forms as the program joins them. A Form1 here is never shown, so its Load, with
+''' the expiry check, never runs.
+''' </summary>
+Module TestKit
+
+    Public ReadOnly SJis As Encoding = Encoding.GetEncoding("Shift_JIS")
+
+    ''' <summary>
+    ''' A fixed-position record from pairs of 1-based Shift_JIS byte positions and texts, in order.
+    ''' </summary>
+    Public Function Rec(ByVal ParamArray Parts() As Object) As String
+        Dim s As String = ""
+        For i As Integer = 0 To Parts.Length - 1 Step 2
+            s = s & New String(" "c, Parts(i) - 1 - SJis.GetByteCount(s)) & Parts(i + 1)
+        Next
+        Return s
+    End Function
+
+    ''' <summary>The 12-character key: date, venue code and race number.</summary>
+    Public Function RaceKey(ByVal Day As String, ByVal Jyo As String, ByVal RaceNo As String) As String
+        Return Day & Jyo & RaceNo
+    End Function
+
+    Public Function RaRecord(ByVal Day As String, ByVal Jyo As String, ByVal RaceNo As String, ByVal HHMM As String, ByVal Title As String, Optional ByVal Grade As String = "11") As String
+        Return Rec(1, "RA7", 12, Day & Jyo & "0101" & RaceNo, 593, Title, 706, Grade, 874, HHMM)
+    End Function
+
+    ''' <summary>An odds or payout record (O1-O6, HR, ...) with its data kind and a body.</summary>
+    Public Function KeyRecord(ByVal Spec As String, ByVal Kubun As String, ByVal Day As String, ByVal Jyo As String, ByVal RaceNo As String, ByVal Body As String) As String
+        Return Rec(1, Spec & Kubun, 12, Day & Jyo & "0101" & RaceNo, 28, Body)
+    End Function
+
+    Public Function NewTempFolder() As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "jvd" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Return Folder
+    End Function
+
+    ''' <summary>
+    ''' A Form1 picked at Day, with the save folder in a new temp folder, made by MakeFolder.
+    ''' </summary>
+    Public Function NewForm(ByVal Day As Date) As Form1
+        Dim F As New Form1
+        MyForm = F
+        ModeJVD = False
+        ModeFtpDown = False
+        ModeFtpUp = False
+        RegSaveFolder = NewTempFolder()
+        RegLocFolder = NewTempFolder()
+        F.DateTimePicker1.Value = Day
+        F.MakeFolder()
+        Return F
+    End Function
+
+    ''' <summary>Registers a race's key the way FGridShow does, then feeds its RA record.</summary>
+    Public Sub AddRace(ByVal F As Form1, ByVal Record As String)
+        F.DRRace.GetArgFromKey(Mid(Record, 12, 10) & Mid(Record, 26, 2))
+        F.DRRace.SetData(Record & vbCrLf)
+    End Sub
+
+End Module
