@@ -45,6 +45,8 @@ Module TestKit
     Public Function NewForm(ByVal Day As Date) As Form1
         Dim F As New Form1
         MyForm = F
+        RegMode = "C"
+        RegSaveFolderButton = "C"
         ModeJVD = False
         ModeFtpDown = False
         ModeFtpUp = False
@@ -59,6 +61,23 @@ Module TestKit
     Public Sub AddRace(ByVal F As Form1, ByVal Record As String)
         F.DRRace.GetArgFromKey(Mid(Record, 12, 10) & Mid(Record, 26, 2))
         F.DRRace.SetData(Record & vbCrLf)
+    End Sub
+
+    ''' <summary>Writes a record file for the stand-in, in the JVLINK_DATA folder.</summary>
+    Public Sub ServeRecords(ByVal Name As String, ByVal ParamArray Records() As String)
+        If Environment.GetEnvironmentVariable("JVLINK_DATA") Is Nothing Then
+            Environment.SetEnvironmentVariable("JVLINK_DATA", NewTempFolder())
+        End If
+        File.WriteAllLines(Path.Combine(Environment.GetEnvironmentVariable("JVLINK_DATA"), Name), Records, SJis)
+    End Sub
+
+    ''' <summary>
+    ''' Runs a form's private method: an event handler, as its own control or timer would, or
+    ''' LoadReg and SaveReg, as Load and 終了 do.
+    ''' </summary>
+    Public Sub Raise(ByVal Target As Object, ByVal Name As String)
+        Dim Method As Reflection.MethodInfo = Target.GetType().GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Method.Invoke(Target, If(Method.GetParameters().Length = 0, Nothing, New Object() {Target, EventArgs.Empty}))
     End Sub
 
 End Module
