@@ -34,6 +34,7 @@ Namespace DrabeTo.Network
         ''' </summary>
         Private Buffer(512) As Byte
         Private Bytes As Integer
+        Private Pending As String = ""
         Private ASCII As Encoding = Encoding.ASCII
 
         ' Constructors
@@ -587,10 +588,12 @@ Namespace DrabeTo.Network
         'Control Connection ReadReply
 
         Private Function ReadLine() As String
-            Dim MyString As String = ""
+            ' Lines left over from the last receive come first. A new receive is made only when no
+            ' full line is waiting.
+            Dim MyString As String = Me.Pending
 
 
-            Do
+            Do Until MyString.Contains(ControlChars.Lf)
                 Array.Clear(Buffer, 0, Packet_Size)
                 Bytes = Me.ControlConnectionSocket.Receive(Buffer, Buffer.Length, 0)
                 MyString = MyString & ASCII.GetString(Buffer, 0, Bytes)
@@ -602,14 +605,10 @@ Namespace DrabeTo.Network
 
             Dim ReturnString() As String = MyString.Split(CType(ControlChars.Lf, Char))
 
-            ' A reply ending in LF splits into lines plus an empty last element, so the
-            ' second-to-last element is the last full line. With two elements or fewer the first
-            ' one is used.
-            If ReturnString.Length > 2 Then
-                MyString = ReturnString(ReturnString.Length - 2)
-            Else
-                MyString = ReturnString(0)
-            End If
+            ' The first line is taken and the rest is kept for the next call, so two replies that
+            ' arrive in one receive (125 and 226 after a short transfer) are both read.
+            MyString = ReturnString(0)
+            Me.Pending = String.Join(ControlChars.Lf, ReturnString, 1, ReturnString.Length - 1)
 
 
             'Continue receiving if the reply is not complete
