@@ -9,7 +9,7 @@ Public Class DataServiceTests
 
     Private Function FormWithRace() As Form1
         Dim F As Form1 = NewForm(Day)
-        AddRace(F, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
+        AddRace(F.DRRace, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
         F.FGridInitShow(F.DRRace)
         ' As after the run's start, which schedules every race before the timer's first redraw.
         InvMinLong = 10

@@ -6,7 +6,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub RaceListShowsVenueNumberAndTitle()
         Dim F As Form1 = NewForm(Day)
-        AddRace(F, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
+        AddRace(F.DRRace, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
         F.FGridInitShow(F.DRRace)
         F.FGridShow(F.DRRace, Now, 0)
         F.FGrid.Row = 1

@@ -60,7 +60,7 @@ Public Class FtpTests
         FtpLogout()
 
         Dim F As Form1 = DownloadingForm(Day)
-        AddRace(F, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
+        AddRace(F.DRRace, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
         F.DRWak.GetArgFromKey(Key)
         F.DRPay.GetArgFromKey(Key)
         ModeWak = 2
@@ -80,7 +80,7 @@ Public Class FtpTests
     <Fact>
     Public Sub RunUploadsTheRaceList()
         Dim F As Form1 = UploadingForm()
-        AddRace(F, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
+        AddRace(F.DRRace, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
         F.FGridInitShow(F.DRRace)
         F.FGridShow(F.DRRace, Day, 0)
         Try

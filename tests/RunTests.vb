@@ -12,9 +12,9 @@ Public Class RunTests
     Public Sub RunSchedulesFetchesDueOddsAndStops()
         Dim F As Form1 = NewForm(Day)
         InvMinLong = 10 : InvMinDiv = 15 : InvMinShort = 60 : ModeWak = 1
-        AddRace(F, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
-        AddRace(F, RaRecord(DayText, "06", "01", "1000", "新馬"))
-        AddRace(F, RaRecord(Tomorrow, "08", "12", "1630", "京都記念"))
+        AddRace(F.DRRace, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
+        AddRace(F.DRRace, RaRecord(DayText, "06", "01", "1000", "新馬"))
+        AddRace(F.DRRace, RaRecord(Tomorrow, "08", "12", "1630", "京都記念"))
         F.FGridInitShow(F.DRRace)
         F.FGridShow(F.DRRace, F.DateTimePicker1.Value, 0)
         ModeJVD = True

@@ -58,9 +58,9 @@ Module TestKit
     End Function
 
     ''' <summary>Registers a race's key the way FGridShow does, then feeds its RA record.</summary>
-    Public Sub AddRace(ByVal F As Form1, ByVal Record As String)
-        F.DRRace.GetArgFromKey(Mid(Record, 12, 10) & Mid(Record, 26, 2))
-        F.DRRace.SetData(Record & vbCrLf)
+    Public Sub AddRace(ByVal DR As Form1.JVFRace, ByVal Record As String)
+        DR.GetArgFromKey(Mid(Record, 12, 10) & Mid(Record, 26, 2))
+        DR.SetData(Record & vbCrLf)
     End Sub
 
     ''' <summary>Writes a record file for the stand-in, in the JVLINK_DATA folder.</summary>
