@@ -68,7 +68,7 @@ Namespace AxVSFlex7DAO
 
         Public Overrides Property Text As String
             Get
-                If Grid Is Nothing OrElse Grid(Col, Row).Value Is Nothing Then Return ""
+                If Grid(Col, Row).Value Is Nothing Then Return ""
                 Return Grid(Col, Row).Value.ToString()
             End Get
             Set(ByVal Value As String)

@@ -17,4 +17,12 @@ Public Class Form1Tests
         Assert.Equal(2, F.FGrid.Rows)
     End Sub
 
+    <Fact>
+    Public Sub PickingTheAdminDateSwitchesToAdminMode()
+        Dim F As Form1 = NewForm(Day)
+        AnswerMsgBox()
+        F.DateTimePicker1.Value = #1/1/2001#
+        Assert.Equal("M", RegMode)
+    End Sub
+
 End Class

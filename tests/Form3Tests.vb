@@ -77,16 +77,7 @@ Public Class Form3Tests
     <Fact>
     Public Sub ClientModeAfterOkIsAnswered()
         Dim F3 As Form3 = ShownSettings("M")
-        Dim Answer As New Timer With {.Interval = 100}
-        AddHandler Answer.Tick, Sub()
-                                    Dim Box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(Fm) Fm IsNot F3 AndAlso Fm.Modal)
-                                    Dim Ok As Button = If(Box Is Nothing, Nothing, Box.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text = "OK"))
-                                    If Ok IsNot Nothing Then
-                                        Answer.Stop()
-                                        Ok.PerformClick()
-                                    End If
-                                End Sub
-        Answer.Start()
+        AnswerMsgBox()
         F3.TabControl1.SelectedTab = F3.TabPage4
         F3.Button1.PerformClick()
         Assert.Equal("C", RegMode)

@@ -56,6 +56,32 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub LastTickStopsWithAFinalPayoutPass()
+        Dim F As Form1 = NewForm(Day)
+        AddRace(F.DRRace, RaRecord(DayText, "05", "11", "1540", "日本ダービー"))
+        F.FGridInitShow(F.DRRace)
+        F.FGridShow(F.DRRace, F.DateTimePicker1.Value, 0)
+        ModeJVD = True : ModePay = 2
+        Dim HR As String = KeyRecord("HR", "1", DayText, "05", "11", "payout")
+        ServeRecords("0B12_" & DayText & ".txt", HR)
+        Try
+            F.CheckBoxTimer.Checked = True
+            ' An earlier tick's redraw, then the race is final.
+            F.FGridShow(F.DRRace, Now, 1)
+            F.DRRace.SetFileStatus(1, 3)
+            SkpaTime = Now.AddMinutes(1)
+            AnswerMsgBox()
+            Raise(F, "Timer1_Tick")
+            Assert.False(F.CheckBoxTimer.Checked)
+            Assert.False(F.Timer1.Enabled)
+            Assert.Equal(HR & vbCrLf, File.ReadAllText(Path.Combine(SaveFolder, "東京" & DayText & "R11.pay"), Encoding.Default))
+            Assert.Equal(3, F.DRRace.GetPayStatus(1))
+        Finally
+            F.CheckBoxTimer.Checked = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClosingDeletesWorkFilesAndSavesSettings()
         Dim F As Form1 = NewForm(Day)
         For Each Name As String In {"a.wak$", "a.wak#", "東京" & DayText & "R11.wak"}

@@ -80,4 +80,19 @@ Module TestKit
         Method.Invoke(Target, If(Method.GetParameters().Length = 0, Nothing, New Object() {Target, EventArgs.Empty}))
     End Sub
 
+    ''' <summary>
+    ''' Answers the next message box with its OK button, from the message loop that the box runs.
+    ''' </summary>
+    Public Sub AnswerMsgBox()
+        Dim Answer As New Timer With {.Interval = 100}
+        AddHandler Answer.Tick, Sub()
+                                    Dim Ok As Button = Application.OpenForms.Cast(Of Form).Where(Function(Fm) Fm.Modal).SelectMany(Function(Fm) Fm.Controls.OfType(Of Button)).FirstOrDefault(Function(B) B.Text = "OK")
+                                    If Ok IsNot Nothing Then
+                                        Answer.Stop()
+                                        Ok.PerformClick()
+                                    End If
+                                End Sub
+        Answer.Start()
+    End Sub
+
 End Module
