@@ -6,15 +6,12 @@
 Namespace AxJVDTLabLib
 
     Public Class AxJVLink
-        Inherits Control
-        Implements System.ComponentModel.ISupportInitialize
+        Inherits AxStandIn
 
         Private ReadOnly SJis As Encoding = Encoding.GetEncoding("Shift_JIS")
         Private Records As Queue(Of String)
         Private RecordFile As String
         Private FilesIn As Integer
-
-        Public Property OcxState As AxHost.State
 
         Public Function JVInit(ByVal sid As String) As Integer
             Return 0
@@ -65,12 +62,6 @@ Namespace AxJVDTLabLib
             FilesIn = 0
             Return 0
         End Function
-
-        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
-        End Sub
-
-        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
-        End Sub
 
     End Class
 

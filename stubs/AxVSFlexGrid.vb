@@ -1,7 +1,7 @@
 ' Stand-in for the VSFlexGrid ActiveX grid control, which can't be had here: a working grid built
 ' on the Windows Forms DataGridView, with only the members that Form1 calls. Cols and Rows set
 ' exactly that many columns and rows; row 0 and column 0 are plain cells. Widths and heights are
-' in twips (15 to a pixel). OcxState is accepted and ignored.
+' in twips (15 to a pixel).
 
 Namespace VSFlex7DAO
 
@@ -15,8 +15,7 @@ End Namespace
 Namespace AxVSFlex7DAO
 
     Public Class AxVSFlexGrid
-        Inherits Control
-        Implements System.ComponentModel.ISupportInitialize
+        Inherits AxStandIn
 
         Private Const TwipsPerPixel As Integer = 15
         Private ReadOnly Grid As New DataGridView
@@ -29,8 +28,6 @@ Namespace AxVSFlex7DAO
             Grid.ReadOnly = True
             Controls.Add(Grid)
         End Sub
-
-        Public Property OcxState As AxHost.State
 
         Public Property Row As Integer
 
@@ -94,12 +91,6 @@ Namespace AxVSFlex7DAO
                 End If
             End Set
         End Property
-
-        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
-        End Sub
-
-        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
-        End Sub
 
     End Class
 

@@ -97,6 +97,7 @@ Public Class FtpTests
         Dim Race As String = RaRecord(Format(Today, "yyyyMMdd"), "05", "11", "1540", "日本ダービー")
         Directory.CreateDirectory(Path.GetDirectoryName(Server.DayFile("RARace.dat$")))
         File.WriteAllBytes(Server.DayFile("RARace.dat$"), Encoding.Default.GetBytes(Race & vbCrLf))
+        ' Picking the day again reloads its race list.
         F.DateTimePicker1.Value = Today.AddDays(-1)
         F.DateTimePicker1.Value = Today
         Assert.Equal(Race & vbCrLf, File.ReadAllText(Path.Combine(SaveFolder, "RARace.dat$"), Encoding.Default))
