@@ -81,32 +81,32 @@ Public Class Form1
 
         RegFtpDomain(1) = "ftp1.example"
         RegFtpPort(1) = 21
-        RegFtpUser(1) = "ftpuser1"
-        RegFtpPass(1) = "YOUR_FTP_PASSWORD_1"
+        RegFtpUser(1) = GetSetting("JVDataDown", "FtpSetting", "RegFtpUser1", "ftpuser1")
+        RegFtpPass(1) = GetSetting("JVDataDown", "FtpSetting", "RegFtpPass1", "YOUR_FTP_PASSWORD_1")
         RegFtpFolder(1) = "ftp/JVDData"
 
         RegFtpDomain(2) = "ftp2.example"
         RegFtpPort(2) = 21
-        RegFtpUser(2) = "ftpuser2"
-        RegFtpPass(2) = "YOUR_FTP_PASSWORD_2"
+        RegFtpUser(2) = GetSetting("JVDataDown", "FtpSetting", "RegFtpUser2", "ftpuser2")
+        RegFtpPass(2) = GetSetting("JVDataDown", "FtpSetting", "RegFtpPass2", "YOUR_FTP_PASSWORD_2")
         RegFtpFolder(2) = "ftp/JVDData"
 
         RegFtpDomain(3) = "ftp3.example"
         RegFtpPort(3) = 21
-        RegFtpUser(3) = "ftpuser3"
-        RegFtpPass(3) = "YOUR_FTP_PASSWORD_3"
+        RegFtpUser(3) = GetSetting("JVDataDown", "FtpSetting", "RegFtpUser3", "ftpuser3")
+        RegFtpPass(3) = GetSetting("JVDataDown", "FtpSetting", "RegFtpPass3", "YOUR_FTP_PASSWORD_3")
         RegFtpFolder(3) = "public_ftp/JVDData"
 
         RegFtpDomain(4) = "ftp4.example"
         RegFtpPort(4) = 21
         RegFtpFolder(4) = "ftp/JVDData"
-        RegFtpUser(4) = "ftpuser4"
-        RegFtpPass(4) = "YOUR_FTP_PASSWORD_4"
+        RegFtpUser(4) = GetSetting("JVDataDown", "FtpSetting", "RegFtpUser4", "ftpuser4")
+        RegFtpPass(4) = GetSetting("JVDataDown", "FtpSetting", "RegFtpPass4", "YOUR_FTP_PASSWORD_4")
 
         RegFtpDomain(5) = "203.0.113.5"
         RegFtpPort(5) = 21
-        RegFtpUser(5) = "admin"
-        RegFtpPass(5) = "YOUR_FTP_PASSWORD_5"
+        RegFtpUser(5) = GetSetting("JVDataDown", "FtpSetting", "RegFtpUser5", "admin")
+        RegFtpPass(5) = GetSetting("JVDataDown", "FtpSetting", "RegFtpPass5", "YOUR_FTP_PASSWORD_5")
         RegFtpFolder(5) = "/home/htdocs/public_ftp/JVDData"
 
     End Sub
@@ -359,7 +359,7 @@ Public Class Form1
                         ' sa is whole hours and ss is total minutes to the start, so 95 minutes
                         ' shows as "01:35前". Within 20 minutes the cell turns pink, and at 0 or
                         ' less it shows "Race".
-                        sa = DateAndTime.DateDiff("h", NowTime, DR.GetRaceTime(i))
+                        sa = DateAndTime.DateDiff("n", NowTime, DR.GetRaceTime(i)) \ 60
                         ss = DateAndTime.DateDiff("n", NowTime, DR.GetRaceTime(i))
                         .Text = Format(sa, "00") & ":" & Format(ss Mod 60, "00") & "前"
                         If ss > 20 Then
@@ -594,9 +594,9 @@ Public Class Form1
             End If
         End If
 
-        ' The dialog is disposed under the same condition it was created, so it is never touched
-        ' when it was not shown.
-        If filecount > 0 Then
+        ' The dialog is disposed only when it was created, so it is never touched when it was not
+        ' shown.
+        If Not (DlgForm Is Nothing) Then
             DlgForm.Dispose()
             DlgForm = Nothing
         End If
@@ -930,7 +930,7 @@ Public Class Form1
         End If
         '処理中ファイルのチェック
         iv = DateAndTime.DateDiff("s", NowTime, SkpaTime)
-        If iv < 1 Then
+        If iv < 1 And (ModeFtpUp Or ModeFtpDown) Then
             FtpLogin()
             FtpChangeFolder()
             FTP.SetBinaryMode(False)

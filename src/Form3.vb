@@ -128,10 +128,10 @@ Public Class Form3
         ModeSe = ListBoxSe.SelectedIndex + 1
         ModeJc = ListBoxJc.SelectedIndex + 1
 
-        ' Auto saves server number 1 but leaves ServerNo at whatever the last radio change or
+        ' Auto saves server number 0 but leaves ServerNo at whatever the last radio change or
         ' server test set.
         If RadioButtonServerAuto.Checked = True Then
-            RegFtpServerNo = 1
+            RegFtpServerNo = 0
         ElseIf RadioButtonServer1.Checked = True Then
             RegFtpServerNo = 1
             ServerNo = 1

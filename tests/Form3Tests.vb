@@ -38,11 +38,26 @@ Public Class Form3Tests
         Catch ex As ArgumentException
         End Try
         Raise(MyForm, "SaveReg")
+        SaveSetting("JVDataDown", "FtpSetting", "RegFtpPass3", "changed")
         InvMinLong = 5 : ModeWak = 3 : ModeWh = 2 : ModeSe = 2 : ModeJc = 2 : ModeFtpDown = False
         Raise(MyForm, "LoadReg")
         Assert.Equal({20, 30, 2, 1, 3, 1}, {InvMinLong, InvMinDiv, ModeWak, ModeWh, ModeSe, ModeJc})
         Assert.Equal({3, 3}, {RegFtpServerNo, ServerNo})
         Assert.True(ModeFtpDown)
+        Assert.Equal("changed", RegFtpPass(3))
+
+        ' The automatic server choice is kept too.
+        F3 = New Form3
+        F3.Show()
+        F3.RadioButtonServerAuto.Checked = True
+        F3.ButtonOk.PerformClick()
+        Raise(MyForm, "SaveReg")
+        Raise(MyForm, "LoadReg")
+        F3 = New Form3
+        F3.Show()
+        Assert.True(F3.RadioButtonServerAuto.Checked)
+        F3.Close()
+        DeleteSetting("JVDataDown")
     End Sub
 
     <Fact>

@@ -46,12 +46,50 @@ Public Class FtpClientTests
         ' The server already holds the whole length: nothing is sent.
         Assert.True(Client.UploadFile(Path.Combine(Local, "up.txt"), True))
         Assert.Equal("ABCdef", File.ReadAllText(ServerFile("up.txt")))
+        ' The next download starts at 0, goes to the current folder without a local name, and
+        ' replaces a longer copy there.
+        File.WriteAllText(Path.Combine(Local, "up.txt"), "0123456789")
+        Dim Current As String = Environment.CurrentDirectory
+        Try
+            Environment.CurrentDirectory = Local
+            Assert.True(Client.DownloadFile("up.txt"))
+        Finally
+            Environment.CurrentDirectory = Current
+        End Try
+        Assert.Equal("ABCdef", File.ReadAllText(Path.Combine(Local, "up.txt")))
 
         File.WriteAllText(ServerFile("down.txt"), "abcdef")
         File.WriteAllText(Path.Combine(Local, "down.txt"), "XYZ")
         Assert.True(Client.DownloadFile("down.txt", Path.Combine(Local, "down.txt"), True))
         Assert.Equal("XYZdef", File.ReadAllText(Path.Combine(Local, "down.txt")))
         Client.ServerLogout()
+    End Sub
+
+    Private Function ScriptedClient(ByVal Pasv As String, ByVal Nlst As String, ByVal ParamArray Listing() As String) As DrabeTo.Network.FTPClientClass
+        Dim Fake As New ScriptedFtp(New Dictionary(Of String, String) From {{"USER", "230 in"}, {"PASV", Pasv}, {"NLST", Nlst}, {"RETR", "150 here"}, {"STOR", "150 here"}}, Listing)
+        Dim C As New DrabeTo.Network.FTPClientClass("127.0.0.1", "", "u", "p", Fake.Port)
+        Assert.True(C.ServerLogin())
+        Return C
+    End Function
+
+    <Fact>
+    Public Sub ListingReportedFinishedAtOnceComesWhole()
+        Dim C As DrabeTo.Network.FTPClientClass = ScriptedClient("227 Entering passive mode (127,0,0,1,{0}).", "226 done", "a.txt" & vbCrLf, "b.txt" & vbCrLf)
+        Dim Listing As Task(Of String()) = Task.Run(Function() C.GetFileList(False))
+        Assert.True(Listing.Wait(5000))
+        Assert.Equal({"a.txt", "b.txt"}, Listing.Result.Select(Function(N) N.Trim()).Where(Function(N) N <> "").ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub NoDataConnectionEndsTheTransferWithAFailure()
+        File.WriteAllText(Path.Combine(Local, "up.txt"), "abc")
+        ' PASV refused, then a PASV port where nothing listens.
+        For Each Pasv As String In {"425 no data connection", "227 Entering passive mode (127,0,0,1,{0})."}
+            Dim C As DrabeTo.Network.FTPClientClass = ScriptedClient(Pasv, "150 here")
+            Assert.Null(C.GetFileList(False))
+            Assert.False(C.DownloadFile("a.txt", Path.Combine(Local, "a.txt")))
+            Assert.False(C.UploadFile(Path.Combine(Local, "up.txt")))
+        Next
     End Sub
 
 End Class

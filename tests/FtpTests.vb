@@ -124,6 +124,13 @@ Public Class FtpTests
         SkpaTime = Now.AddSeconds(-1)
         Down.DownUp(Down.DRRace, Now)
         Assert.Equal("sim state", File.ReadAllText(Path.Combine(SaveFolder, yymmddsim)))
+
+        ' With neither upload nor download on, the server is left alone.
+        File.Delete(Path.Combine(SaveFolder, yymmddsim))
+        ModeFtpDown = False
+        SkpaTime = Now.AddSeconds(-1)
+        Down.DownUp(Down.DRRace, Now)
+        Assert.False(File.Exists(Path.Combine(SaveFolder, yymmddsim)))
     End Sub
 
     <Fact>

@@ -198,6 +198,7 @@ Namespace DrabeTo.Network
 
             Catch ex As Exception
                 Me.MessageString = ex.Message
+                If Not (Me.ControlConnectionSocket Is Nothing) Then Me.ControlConnectionSocket.Close()
                 Return False
             Finally
 
@@ -221,6 +222,7 @@ Namespace DrabeTo.Network
             Dim MyString As String = ""
             'PASVコマンド
             Me.DataConnectionSocket = CreateDataSocket()
+            If Me.DataConnectionSocket Is Nothing Then Return Nothing
             If ListSW Then
                 ' ListSW adds "-al" to NLST. With an empty Mask the command becomes "NLST  -al".
                 SendCommand("NLST " & Mask & " -al")
@@ -234,6 +236,7 @@ Namespace DrabeTo.Network
                 Me.ReplyValue <> 125 And _
                 Me.ReplyValue <> 226 Then
                 Me.MessageString = Me.Reply
+                Me.DataConnectionSocket.Close()
                 Return Nothing
             End If
 
@@ -241,9 +244,9 @@ Namespace DrabeTo.Network
                 Array.Clear(Buffer, 0, Buffer.Length)
                 Bytes = Me.DataConnectionSocket.Receive(Buffer, Buffer.Length, 0)
                 MyString = MyString & ASCII.GetString(Buffer, 0, Bytes)
-                ' The same rule applies here: the listing is read until one receive returns fewer
-                ' than Buffer.Length bytes.
-                If Bytes < Buffer.Length Then Exit Do
+                ' The listing is read until the server closes the data connection, as in
+                ' DownloadFile.
+                If Bytes <= 0 Then Exit Do
             Loop
 
             ' The text is split on LF only, so entries may keep a trailing CR and the last element
@@ -251,7 +254,8 @@ Namespace DrabeTo.Network
             Dim ReturnString() As String = MyString.Split(CType(ControlChars.Lf, Char))
             Me.DataConnectionSocket.Close() 'データコネクション キャンセル
             Me.DataConnectionSocket = Nothing
-            ReadReply()
+            ' A listing already reported finished has no second reply to wait for.
+            If Me.ReplyValue <> 226 Then ReadReply()
             If Me.ReplyValue <> 226 Then
                 Me.MessageString = Me.Reply
                 Return Nothing
@@ -305,12 +309,12 @@ Namespace DrabeTo.Network
         'Downloading a file from the server
         Public Function DownloadFile(ByVal ServerFileName As String) As Boolean
 
-            Return DownloadFile(ServerFileName, "", False)
+            Return DownloadFile(ServerFileName, Path.GetFileName(ServerFileName), False)
         End Function
 
         Public Function DownloadFile(ByVal ServerFileName As String, ByVal ResumeSW As Boolean) As Boolean
 
-            Return DownloadFile(ServerFileName, "", ResumeSW)
+            Return DownloadFile(ServerFileName, Path.GetFileName(ServerFileName), ResumeSW)
         End Function
 
         Public Function DownloadFile(ByVal ServerFileName As String, ByVal LocalFileName As String) As Boolean
@@ -337,6 +341,10 @@ Namespace DrabeTo.Network
             LocalFileStr = New FileStream(LocalFileName, FileMode.Open)
             'データコネクション
             Me.DataConnectionSocket = CreateDataSocket()
+            If Me.DataConnectionSocket Is Nothing Then
+                LocalFileStr.Close()
+                Return False
+            End If
 
             'Resume downloading?
             If ResumeSW Then
@@ -346,7 +354,7 @@ Namespace DrabeTo.Network
                     SendCommand("REST " & iLen)
                     If Me.ReplyValue <> 350 Then
                         ' If the server refuses REST, writing starts at offset 0 of the existing
-                        ' local file.
+                        ' local file, which is cut there once the transfer starts.
                         iLen = 0
                     End If
                 End If
@@ -369,6 +377,8 @@ Namespace DrabeTo.Network
                 Return False
             End If
 
+            ' Whatever lies past the writing start is old data and goes.
+            LocalFileStr.SetLength(LocalFileStr.Position)
             Do
                 Array.Clear(Buffer, 0, Buffer.Length)
                 Bytes = Me.DataConnectionSocket.Receive(Buffer, Buffer.Length, 0)
@@ -418,6 +428,10 @@ Namespace DrabeTo.Network
 
 
             Me.DataConnectionSocket = CreateDataSocket()
+            If Me.DataConnectionSocket Is Nothing Then
+                LocalFileStr.Close()
+                Return False
+            End If
 
             If ResumeSW Then
                 'Set to binary mode
@@ -436,7 +450,8 @@ Namespace DrabeTo.Network
             'if iLen > 0 then the file already has part of it
             If 0 < iLen And iLen = LocalFileStr.Length Then
                 ' If the server already holds the full length, nothing is sent and no STOR is
-                ' issued. MessageString keeps the REST reply.
+                ' issued. The restart point goes back to 0, and MessageString keeps the SIZE reply.
+                SendCommand("REST 0")
                 Me.DataConnectionSocket.Close()
                 LocalFileStr.Close()
                 Return True
@@ -681,13 +696,15 @@ Namespace DrabeTo.Network
             Dim EP As New IPEndPoint(CType(Me.ControlConnectionSocket.RemoteEndPoint, IPEndPoint).Address, port)
 
             Try
-                ' A failed connect does not throw to the caller. The socket is still returned and
-                ' DataConnection is set to False.
+                ' A failed connect does not throw to the caller. The socket is closed, Nothing is
+                ' returned and DataConnection is set to False.
                 Me.DataConnectionSocket.Connect(EP)
                 Me.DataConnection = True
             Catch ex As Exception
-                Me.MessageString = Me.Reply
+                Me.MessageString = ex.Message
                 Me.DataConnection = False
+                Me.DataConnectionSocket.Close()
+                Return Nothing
             End Try
 
             Return Me.DataConnectionSocket
