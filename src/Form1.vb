@@ -359,8 +359,8 @@ Public Class Form1
                         ' sa is whole hours and ss is total minutes to the start, so 95 minutes
                         ' shows as "01:35前". Within 20 minutes the cell turns pink, and at 0 or
                         ' less it shows "Race".
-                        sa = DateAndTime.DateDiff("n", NowTime, DR.GetRaceTime(i)) \ 60
                         ss = DateAndTime.DateDiff("n", NowTime, DR.GetRaceTime(i))
+                        sa = ss \ 60
                         .Text = Format(sa, "00") & ":" & Format(ss Mod 60, "00") & "前"
                         If ss > 20 Then
                             .CellBackColor = Color.LightGray
