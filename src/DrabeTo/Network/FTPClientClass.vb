@@ -613,9 +613,8 @@ Namespace DrabeTo.Network
                 Bytes = Me.ControlConnectionSocket.Receive(Buffer, Buffer.Length, 0)
                 MyString = MyString & ASCII.GetString(Buffer, 0, Bytes)
                 Console.WriteLine("FTP>>" & ASCII.GetString(Buffer, 0, Bytes))
-                ' A full 513-byte receive is taken to mean more data follows. A shorter one ends
-                ' the read.
-                If Bytes < Buffer.Length Then Exit Do
+                ' A line may come in several receives. Only a closed connection ends the read early.
+                If Bytes <= 0 Then Exit Do
             Loop
 
             Dim ReturnString() As String = MyString.Split(CType(ControlChars.Lf, Char))
