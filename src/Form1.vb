@@ -24,7 +24,6 @@ Public Class Form1
     Public DRJc As New JVFPay(128)
 
     Private Sub LoadReg()
-        Dim St1 As String
 
         '起動モード
         RegMode = GetSetting("JVDataDown", "Mode", "RegMode", "C")
@@ -207,7 +206,6 @@ Public Class Form1
 
     Private Sub ReadDRRace()
 
-        Dim ii As Integer
         '日付が変わった時の処理
         If Math.Abs(DateAndTime.DateDiff("d", Now, DateTimePicker1.Value)) < 14 Then   '時系列表示は２週間前まで
             'Initialize
@@ -462,12 +460,10 @@ Public Class Form1
     ''' </summary>
     Public Function JVDPayFromFtp(ByVal DR As JVFRace, ByVal i As Integer, ByRef DP As JVFPay, ByVal Ext As String, ByVal Mode As Integer) As Integer
 
-        Dim Ext1 As String
-        Ext1 = "#"
         '払い戻しデータのダウンロード
-        FTP.DownloadFile(RegFtpFolder(ServerNo) & FtpSubFolder & "/" & DR.GetFtpFileName(i) & "." & Ext & Ext1, SaveFolder & "\" & DR.GetSaveFileName(i) & "." & Ext & Ext1)
+        FTP.DownloadFile(RegFtpFolder(ServerNo) & FtpSubFolder & "/" & DR.GetFtpFileName(i) & "." & Ext & "#", SaveFolder & "\" & DR.GetSaveFileName(i) & "." & Ext & "#")
         '払い戻しデータ蓄積と書き込み
-        FileToJVDPay(SaveFolder & "\" & DR.GetSaveFileName(i) & "." & Ext & Ext1, Ext, DP, Mode)
+        FileToJVDPay(SaveFolder & "\" & DR.GetSaveFileName(i) & "." & Ext & "#", Ext, DP, Mode)
 
     End Function
 
@@ -507,19 +503,15 @@ Public Class Form1
 
     Public Function JVDRace(ByVal Date1 As DateTime) As Integer
         Dim Err As Long
-        Dim FromTime, ToTime, Buff As String
+        Dim Buff As String
         Dim BuffSize As Integer
         Dim Datatype As String
-        Dim Option1 As Integer
         Dim filecount As Integer
         Dim Downloadcount As Integer
-        Dim Cnt As Integer
-        Dim readcount As Integer
         Dim OpenMode As Integer
         Dim RecdSpec As String
         Dim StrB As String
         Dim Date2 As String
-        Dim Spec As String
         Dim FileName As String
         Dim DlgForm As Form2
 
@@ -539,7 +531,7 @@ Public Class Form1
 
         ' Opens RACE data from a fixed start point with option 2. A return of -1 is not reported
         ' as an error.
-        Err = AxJVLink1.JVOpen(DataType, "20050300000000", OpenMode, Downloadcount, filecount, RecdSpec)
+        Err = AxJVLink1.JVOpen(DataType, FromTime, OpenMode, Downloadcount, filecount, RecdSpec)
         If Err < 0 Then
             ' 終了処理
             If Err <> -1 Then MsgBox("JVRTOpenエラー。RC=" & Err)
@@ -729,7 +721,6 @@ Public Class Form1
 
     Private Sub CheckBoxTimer_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBoxTimer.CheckedChanged
 
-        Dim Line1 As Integer, StrB(1) As String
         Dim ii As Integer, i As Integer
         Dim sa As Long
         If CheckBoxTimer.Checked = True Then
@@ -770,7 +761,6 @@ Public Class Form1
             ' Grid column 0 is used as scratch storage for the minutes until each start. The two
             ' loops below read it back with CDbl, so this fill must come first. The cells are
             ' blanked again afterwards.
-            Line1 = 0
             For ii = 1 To DRRace.GetLineDataMax
                 sa = DateAndTime.DateDiff("n", Date1, DRRace.GetRaceTime(ii))
                 FGrid.Col = 0
@@ -825,7 +815,7 @@ Public Class Form1
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
         'データ状態のチェック
-        Dim ii As Integer, i As Integer, iNow As DateTime
+        Dim ii As Integer, iNow As DateTime
         Dim st1 As Integer
         st1 = 0
         '全てのレースが終了してないか調査
@@ -1230,10 +1220,8 @@ Public Class Form1
 
         Public Function GetJyoColor(ByVal Int1 As Integer) As System.Drawing.Color
 
-            Dim tmp1 As String, tmp2 As Integer
-            tmp1 = GetJyoName(Int1)
             ' Rows are coloured by venue name, and venues not listed are white.
-            Select Case tmp1
+            Select Case GetJyoName(Int1)
                 '札幌、函館、福島、新潟、東京、中京、京都、阪神、中山、小倉
                 Case "札幌" : Return Color.MistyRose
                 Case "函館" : Return Color.PeachPuff
@@ -1319,11 +1307,9 @@ Public Class Form1
 
         Private Sub SetFileStatus(ByVal Int1 As Integer)
 
-            Dim tmp1 As String
-            tmp1 = GetDataKubun(Int1)
             ' Maps the record's data kind to a race status: 1 or 2 give 1 (Rest), 3 gives 2 (Now),
             ' 4 or 5 give 3 (Finish). Any other value leaves the previous status in place.
-            Select Case tmp1
+            Select Case GetDataKubun(Int1)
                 Case "1" : FileStatus(Int1) = 1       '登録
                 Case "2" : FileStatus(Int1) = 1       '停止
                 Case "3" : FileStatus(Int1) = 2       '中止
@@ -1438,11 +1424,9 @@ Public Class Form1
 
         Private Sub SetFileStatus(ByVal Int1 As Integer)
 
-            Dim tmp1 As String
-            tmp1 = GetDataKubun(Int1)
             ' For payouts the kinds 1, 2, 9 and 0 count as finished (3), and everything else falls
             ' back to 1.
-            Select Case tmp1
+            Select Case GetDataKubun(Int1)
                 Case "1" : FileStatus(Int1) = 3       '登録
                 Case "2" : FileStatus(Int1) = 3       '停止
                 Case "9" : FileStatus(Int1) = 3       '中止
