@@ -196,7 +196,7 @@ Public Class Form1
     Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
 
         ' Picking this fixed date switches RegMode to "M".
-        If CDate(Format(DateTimePicker1.Value, "yyyy/MM/dd")) = "2001/01/01" Then
+        If CDate(Format(DateTimePicker1.Value, "yyyy/MM/dd")) = PasswordDate Then
             MsgBox("管理者モードになりました。")
             RegMode = "M"
         End If
@@ -1331,7 +1331,7 @@ Public Class Form1
 
         End Function
 
-        Public Sub SetSaveData(ByVal Str1 As String, ByVal FileName As String, ByVal FtpFileName As String, ByVal key As Integer)
+        Public Sub SetSaveData(ByVal Str1 As String, ByVal FileName As String, ByVal FtpFileName As String, ByVal Mode As Integer)
             Dim Int1 As Integer
             Int1 = GetArg(Str1)
             ' An identical repeat of the last record for this key is ignored, so no file is
@@ -1340,7 +1340,7 @@ Public Class Form1
                 LineData(Int1) = Str1
                 ' Mode 1 appends every change to a local time-series file. Mode 2 overwrites the
                 ' file so it holds only the latest record. Any other value keeps nothing locally.
-                Select Case key
+                Select Case Mode
                     Case 1
                         FileAppend(Str1, SaveFolder & "\" & FileName)
                     Case 2
@@ -1351,7 +1351,7 @@ Public Class Form1
                     ' Mode 1 uploads both a cumulative "$" file and a latest-only "#" file. Mode 2
                     ' uploads only "#". The caller must already be logged in and in the day
                     ' folder, which DownUp does before JVDOdds.
-                    Select Case key
+                    Select Case Mode
                         Case 1
                             FTP.SetBinaryMode(False)
                             FileAppend(Str1, LocFolder & "\" & FtpFileName & "$")
