@@ -30,9 +30,9 @@ Namespace DrabeTo.Network
         Private ReplyValue As Integer
         Public Const Packet_Size As Integer = 512
         ''' <summary>
-        ''' In VB this declares upper bound 512, so Buffer.Length is 513, one more than Packet_Size.
+        ''' In VB this declares upper bound Packet_Size, so Buffer.Length is one more than Packet_Size.
         ''' </summary>
-        Private Buffer(512) As Byte
+        Private Buffer(Packet_Size) As Byte
         Private Bytes As Integer
         Private Pending As String = ""
         Private ASCII As Encoding = Encoding.ASCII
@@ -200,8 +200,6 @@ Namespace DrabeTo.Network
                 Me.MessageString = ex.Message
                 If Not (Me.ControlConnectionSocket Is Nothing) Then Me.ControlConnectionSocket.Close()
                 Return False
-            Finally
-
             End Try
 
         End Function
@@ -251,7 +249,7 @@ Namespace DrabeTo.Network
 
             ' The text is split on LF only, so entries may keep a trailing CR and the last element
             ' may be empty.
-            Dim ReturnString() As String = MyString.Split(CType(ControlChars.Lf, Char))
+            Dim ReturnString() As String = MyString.Split(ControlChars.Lf)
             Me.DataConnectionSocket.Close() 'データコネクション キャンセル
             Me.DataConnectionSocket = Nothing
             ' A listing already reported finished has no second reply to wait for.
@@ -617,7 +615,7 @@ Namespace DrabeTo.Network
                 If Bytes <= 0 Then Exit Do
             Loop
 
-            Dim ReturnString() As String = MyString.Split(CType(ControlChars.Lf, Char))
+            Dim ReturnString() As String = MyString.Split(ControlChars.Lf)
 
             ' The first line is taken and the rest is kept for the next call, so two replies that
             ' arrive in one receive (125 and 226 after a short transfer) are both read.
@@ -677,14 +675,14 @@ Namespace DrabeTo.Network
 
             'Extract the port number from the server reply; the data connection
             'goes to the same host as the control connection
-            Dim strSplit1() As String = Reply.Split(CType("(", Char))
-            Dim strSplit2() As String = strSplit1(1).Split(CType(")", Char))
-            Dim strSplit3() As String = strSplit2(0).Split(CType(",", Char))
+            Dim strSplit1() As String = Reply.Split("("c)
+            Dim strSplit2() As String = strSplit1(1).Split(")"c)
+            Dim strSplit3() As String = strSplit2(0).Split(","c)
 
             ' The reply carries "(h1,h2,h3,h4,p1,p2)" and only p1 and p2 are used: the port is
             ' p1*256+p2, so "(10,0,0,5,19,137)" gives 19*256+137 = 5001.
-            Dim port As Integer = CType(CType(strSplit3(4), Double) * 256, Integer) + _
-                                        CType(strSplit3(5), Integer)
+            Dim port As Integer = CInt(strSplit3(4)) * 256 + _
+                                        CInt(strSplit3(5))
 
 
             'Create the data socket
