@@ -11,19 +11,15 @@ Public Class Form3
     End Sub
 
     Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim Mode1 As String
-        Dim Int2 As Integer
-
         NumericUpDownInvMinLong.Text = InvMinLong
         NumericUpDownInvMinShort.Text = InvMinShort
         NumericUpDownInvMinDiv.Text = InvMinDiv
         TextBoxSaveFolder.Text = RegSaveFolder
 
-        Mode1 = RegSaveFolderButton
-        If Mode1 = "C" Then RadioButtonC.Checked = True
-        If Mode1 = "D" Then RadioButtonD.Checked = True
-        If Mode1 = "E" Then RadioButtonE.Checked = True
-        If Mode1 = "F" Then RadioButtonF.Checked = True
+        If RegSaveFolderButton = "C" Then RadioButtonC.Checked = True
+        If RegSaveFolderButton = "D" Then RadioButtonD.Checked = True
+        If RegSaveFolderButton = "E" Then RadioButtonE.Checked = True
+        If RegSaveFolderButton = "F" Then RadioButtonF.Checked = True
 
         If RegMode = "M" Then
             Panel4.Visible = True
@@ -53,8 +49,7 @@ Public Class Form3
         TextBoxSaveFolder.Text = RegSaveFolder
         TextBoxLocFolder.Text = RegLocFolder
 
-        Int2 = RegFtpServerNo
-        Select Case Int2
+        Select Case RegFtpServerNo
             Case Is = "0"
                 RadioButtonServerAuto.Checked = True
             Case Is = "1"
@@ -174,18 +169,6 @@ Public Class Form3
     End Sub
 
     Private Sub ButtonServerTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonServerTest.Click
-        Dim Str1 As String
-        Dim Str2 As String
-        Dim Str3 As String
-        Dim Str4 As String
-        Dim Str5 As String
-
-        Str1 = "Server1 : "
-        Str2 = "Server2 : "
-        Str3 = "Server3 : "
-        Str4 = "Server4 : "
-        Str5 = "Server5 : "
-
         TextBox1.BackColor = System.Drawing.Color.MidnightBlue
         TextBox2.BackColor = System.Drawing.Color.MidnightBlue
         TextBox3.BackColor = System.Drawing.Color.MidnightBlue
@@ -206,11 +189,11 @@ Public Class Form3
 
         ' Each test overwrites the shared ServerNo. After this sequence it is always 5, whatever
         ' server radio is checked.
-        ServerTest(1, Str1, TextBox1)
-        ServerTest(2, Str2, TextBox2)
-        ServerTest(3, Str3, TextBox3)
-        ServerTest(4, Str4, TextBox4)
-        ServerTest(5, Str5, TextBox5)
+        ServerTest(1, "Server1 : ", TextBox1)
+        ServerTest(2, "Server2 : ", TextBox2)
+        ServerTest(3, "Server3 : ", TextBox3)
+        ServerTest(4, "Server4 : ", TextBox4)
+        ServerTest(5, "Server5 : ", TextBox5)
     End Sub
 
 
